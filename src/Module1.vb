@@ -3,29 +3,33 @@
 ''' these values.
 ''' </summary>
 Module Module1
-    Public contactName As String = ""
+    ''' <summary>
+    ''' Shared terms read by every rename. BeforeLogoff sets them back to these initial values, which
+    ''' match the built-in labels.
+    ''' </summary>
+    Public companyName As String = "Company"
+    Public groupName As String = "Group"
+    Public opportunityName As String = "Opportunity"
+    Public contactName As String = "Contact"
+    Public companiesName As String = "Companies"
+    Public groupsName As String = "Groups"
+    Public opportunitiesName As String = "Opportunities"
+    Public contactsName As String = "Contacts"
+    Public companysmallName As String = "company"
+    Public groupSmallName As String = "group"
     Public contactName2 As String = ""
-    Public companyName As String = ""
     Public companyName2 As String = ""
-    Public groupName As String = ""
     Public groupName2 As String = ""
-    Public opportunityName As String = ""
     Public opportunityName2 As String = ""
     ''' <summary>
     ''' Unlike the names above, these start as Nothing rather than empty, so calling Length on one
     ''' before it is assigned throws.
     ''' </summary>
-    Public contactsName As String
     Public contactsName2 As String
-    Public companiesName As String
     Public companiesName2 As String
-    Public companysmallName As String
     Public companysmallName2 As String
-    Public groupsName As String
-    Public groupSmallName As String
     Public groupsName2 As String
     Public groupSmallName2 As String
-    Public opportunitiesName As String
     Public opportunitiesName2 As String
     Public dbLocation As String = ""
     Public softwareActivated As Boolean = False

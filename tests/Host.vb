@@ -1,0 +1,52 @@
+Imports System.Runtime.Serialization.Formatters.Binary
+Imports Act.UI
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' The host's part in a test: a workgroup folder of its own, the stand-in host window with the
+''' add-on's plug-ins loaded through OnLoad, shown and logged on as the host does it.
+''' </summary>
+Friend Class Host
+    Implements IDisposable
+
+    Public ReadOnly Workgroup As String = Path.Combine(Path.GetTempPath(), "navbar-" & Guid.NewGuid().ToString("N"))
+    Public ReadOnly App As ActApplication
+
+    Public Sub New(ByVal ParamArray plugins() As IPlugin)
+        Directory.CreateDirectory(Workgroup)
+        softwareActivated = False
+        App = New ActApplication(Workgroup)
+        For Each plugin As IPlugin In plugins
+            plugin.OnLoad(App)
+        Next
+        App.Show()
+    End Sub
+
+    ''' <summary>Writes the add-on manager's grant for the given user or team IDs (a test's own setup).</summary>
+    Public Sub Grant(ByVal ParamArray ids() As Guid)
+        Dim settings As New Seldalin.ManageAddons.addonSettings
+        For Each id As Guid In ids
+            settings.enabledAddons(id.ToString()) = New List(Of String) From {"NavBar Manager"}
+        Next
+        Directory.CreateDirectory(Path.Combine(Workgroup, "System"))
+        Using stream As New FileStream(Path.Combine(Workgroup, "System", "EnabledAddons.txt"), FileMode.Create)
+            Call New BinaryFormatter().Serialize(stream, settings)
+        End Using
+    End Sub
+
+    Public Sub Layout(ByVal table As String, ByVal name As String)
+        Directory.CreateDirectory(Path.Combine(Workgroup, "Layouts"))
+        File.WriteAllText(Path.Combine(Workgroup, "Layouts", table & ".txt"), name)
+    End Sub
+
+    Public Function MenuItem(ByVal path As String) As DevComponents.DotNetBar.BarItem
+        Return App.Explorer.CommandBarCollection(0).DNBar.GetItem("act-ui://com.act/application/menu/" & path)
+    End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        App.Close()
+        App.Dispose()
+        Directory.Delete(Workgroup, True)
+    End Sub
+End Class
