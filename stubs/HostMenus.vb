@@ -31,7 +31,7 @@ Namespace Act.UI
             "contact/phonecontact|&Phone Contact...", "contact/opportunity|Opportunities",
             "contact/opportunity/newopportunity|New Opportunity", "contact/opportunity/deleteopportunity|&Delete Opportunity",
             "contact/opportunity/pipeline|Opportunity &Pipeline...", "contact/opportunity/salesgraph|Opportunity &Graph...",
-            "group|Groups", "group/newgroup|New Group", "group/newsubgroup|New Subgroup",
+            "group|Groups", "group/newgroup|New Group", "group/newsubgroup|New Sub-Group",
             "group/addcontact|&Add/Remove Contacts...", "group/addselected|Add Selected to Group...",
             "group/move|&Move Group...", "group/convert|Conver&t to Company...",
             "group/editgroupaccess|&Edit Group Access", "group/editgroupaccess/makegroupsprivate|&Make Group Private",

@@ -74,7 +74,7 @@ Namespace Act.UI
                 associated.Nodes.AddRange({New TreeNode("Contacts"), New TreeNode("Groups"), New TreeNode("Companies")})
                 view.Controls.Add(associated)
             End If
-            view.Controls.Add(New Label With {.Text = name & " (right-click for its menu)", .Dock = DockStyle.Top, .ContextMenu = WordsMenu()})
+            view.Controls.Add(New Label With {.Name = "header", .Text = name & " (right-click for its menu)", .Dock = DockStyle.Top, .ContextMenu = WordsMenu()})
             view.Controls.Add(New NuPicklistControl With {.Dock = DockStyle.Top, .Text = "Contact", .ContextMenu = WordsMenu()})
             Return view
         End Function

@@ -50,3 +50,27 @@ Friend Class Host
         Directory.Delete(Workgroup, True)
     End Sub
 End Class
+
+Friend Module Find
+    ''' <summary>Every control of that type below root, depth first.</summary>
+    Public Function All(Of T As Control)(ByVal root As Control) As List(Of T)
+        Dim found As New List(Of T)
+        For Each child As Control In root.Controls
+            If TypeOf child Is T Then found.Add(DirectCast(child, T))
+            found.AddRange(All(Of T)(child))
+        Next
+        Return found
+    End Function
+
+    ''' <summary>The texts of a control's context menu, sub-items after their item.</summary>
+    Public Function MenuTexts(ByVal control As Control) As String
+        Dim texts As New List(Of String)
+        For Each item As MenuItem In control.ContextMenu.MenuItems
+            texts.Add(item.Text)
+            For Each subItem As MenuItem In item.MenuItems
+                texts.Add(subItem.Text)
+            Next
+        Next
+        Return String.Join("|", texts)
+    End Function
+End Module
