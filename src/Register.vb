@@ -202,13 +202,13 @@ Public Class Register
 
 
             ' Test internet connection to Google
-            If HasInternetConnection("https://google.com") = False Then
+            If HasInternetConnection(GetSetting(companyCode, productCode, "ConnectionCheckAddress", "https://google.com")) = False Then
                 MessageBox.Show("This computer does not have an internet connection." & vbNewLine & "Please connect to the internet and try activating again.", softwareName, MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Return
             End If
 
             ' Test if web server is available
-            If HasInternetConnection("https://activation.example/software/activate") = False Then
+            If HasInternetConnection(GetSetting(companyCode, productCode, "ActivationAddress", "https://activation.example/software/activate")) = False Then
                 MessageBox.Show("The activation server is currently experiencing technical difficulties." & vbNewLine & "Your license code was not processed. Please try again later.", softwareName, MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Return
             End If
@@ -216,7 +216,7 @@ Public Class Register
             ' Connect to the registration server to determine if the value entered is valid
 
             ' Create a Web request to the url
-            request = CType(HttpWebRequest.Create("https://activation.example/software/activate"), HttpWebRequest)
+            request = CType(HttpWebRequest.Create(GetSetting(companyCode, productCode, "ActivationAddress", "https://activation.example/software/activate")), HttpWebRequest)
             System.Net.ServicePointManager.SecurityProtocol = Net.SecurityProtocolType.Ssl3 Or Net.SecurityProtocolType.Tls Or Net.SecurityProtocolType.Tls11 Or Net.SecurityProtocolType.Tls12
 
             'Set the Method property of the request to POST.

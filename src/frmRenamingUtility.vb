@@ -40,7 +40,7 @@ Public NotInheritable Class frmRenamingUtility
                 ' separator. False overwrites the file, so it holds only the latest name.
                 groupFileWriter = My.Computer.FileSystem.OpenTextFileWriter(dbLocation & "groups.txt", False)
                 ' The first character is written upper-cased, so "team" is stored as "Team".
-                groupFileWriter.Write(Microsoft.VisualBasic.Left(groupString.ToUpper, 1) & groupString.TrimStart(CChar(Microsoft.VisualBasic.Left(groupString, 1))))
+                groupFileWriter.Write(Microsoft.VisualBasic.Left(groupString.ToUpper, 1) & Mid(groupString, 2))
                 groupFileWriter.Close()
             Catch ex As Exception
                 Throw ex
@@ -59,7 +59,7 @@ Public NotInheritable Class frmRenamingUtility
 
             Try
                 companyFileWriter = My.Computer.FileSystem.OpenTextFileWriter(dbLocation & "companies.txt", False)
-                companyFileWriter.Write(Microsoft.VisualBasic.Left(companyString.ToUpper, 1) & companyString.TrimStart(CChar(Microsoft.VisualBasic.Left(companyString, 1))))
+                companyFileWriter.Write(Microsoft.VisualBasic.Left(companyString.ToUpper, 1) & Mid(companyString, 2))
                 companyFileWriter.Close()
             Catch ex As Exception
                 Throw ex
@@ -74,7 +74,7 @@ Public NotInheritable Class frmRenamingUtility
 
             Try
                 contactFileWriter = My.Computer.FileSystem.OpenTextFileWriter(dbLocation & "contacts.txt", False)
-                contactFileWriter.Write(Microsoft.VisualBasic.Left(contactString.ToUpper, 1) & contactString.TrimStart(CChar(Microsoft.VisualBasic.Left(contactString, 1))))
+                contactFileWriter.Write(Microsoft.VisualBasic.Left(contactString.ToUpper, 1) & Mid(contactString, 2))
                 contactFileWriter.Close()
             Catch ex As Exception
                 Throw ex
@@ -93,7 +93,7 @@ Public NotInheritable Class frmRenamingUtility
 
             Try
                 opportunityFileWriter = My.Computer.FileSystem.OpenTextFileWriter(dbLocation & "opportunities.txt", False)
-                opportunityFileWriter.Write(Microsoft.VisualBasic.Left(opportunityString.ToUpper, 1) & opportunityString.TrimStart(CChar(Microsoft.VisualBasic.Left(opportunityString, 1))))
+                opportunityFileWriter.Write(Microsoft.VisualBasic.Left(opportunityString.ToUpper, 1) & Mid(opportunityString, 2))
                 opportunityFileWriter.Close()
             Catch ex As Exception
                 Throw ex

@@ -18,6 +18,7 @@ Public Class getNames
     Public Sub OnLoad(ByVal actrunning As Act.UI.ActApplication) _
         Implements Act.UI.IPlugin.OnLoad
         actApp = actrunning
+        HostApplication = actrunning
     End Sub
 
     Public Sub OnUnLoad() Implements Act.UI.IPlugin.OnUnLoad

@@ -74,3 +74,26 @@ Friend Module Find
         Return String.Join("|", texts)
     End Function
 End Module
+
+Friend Module Modal
+    ''' <summary>
+    ''' Runs a click that opens modal windows (dialogs, message boxes) and answers each: a Forms
+    ''' timer started before the click hands every modal window that is open to answer, once.
+    ''' </summary>
+    Public Sub Answer(ByVal click As Action, ByVal answer As Action(Of Form))
+        Dim answered As New HashSet(Of Form)
+        Using timer As New Timer With {.Interval = 200}
+            AddHandler timer.Tick,
+                Sub()
+                    For Each form As Form In New List(Of Form)(Application.OpenForms.Cast(Of Form)())
+                        If form.Modal AndAlso form.Visible AndAlso answered.Add(form) Then
+                            form.BeginInvoke(answer, form)
+                            Exit For
+                        End If
+                    Next
+                End Sub
+            timer.Start()
+            click()
+        End Using
+    End Sub
+End Module
