@@ -40,24 +40,31 @@ Public Class AddonTests
         End Using
     End Sub
 
+    ''' <summary>Clicks Tools > NavBar Manager, fills the dialog, and gives the captions of the message boxes.</summary>
+    Private Shared Function UseDialog(ByVal host As Host, ByVal fill As Action(Of frmRenamingUtility)) As List(Of String)
+        Dim captions As New List(Of String)
+        Modal.Answer(Sub() host.MenuItem("tools/navbarmanager").PerformClick(),
+            Sub(form)
+                If TypeOf form Is frmRenamingUtility Then
+                    Assert.Same(host.App, form.Owner)
+                    fill(DirectCast(form, frmRenamingUtility))
+                    DirectCast(form, frmRenamingUtility).OKButton.PerformClick()
+                Else
+                    captions.Add(form.Text)
+                    form.Close()
+                End If
+            End Sub)
+        Return captions
+    End Function
+
     <Fact>
     Public Sub NavBarManagerDialogWritesTheChosenTablesFile()
         Using host As New Host(New getNames())
             LogonWith(host, "Account")
-            Dim captions As New List(Of String)
-            Modal.Answer(Sub() host.MenuItem("tools/navbarmanager").PerformClick(),
-                Sub(form)
-                    Dim dialog As frmRenamingUtility = TryCast(form, frmRenamingUtility)
-                    If dialog Is Nothing Then
-                        captions.Add(form.Text)
-                        form.Close()
-                    Else
-                        Assert.Same(host.App, dialog.Owner)
-                        dialog.ComboBox1.SelectedItem = "Groups"
-                        dialog.groupTextBox.Text = "oompa"
-                        dialog.OKButton.PerformClick()
-                    End If
-                End Sub)
+            Dim captions As List(Of String) = UseDialog(host, Sub(dialog)
+                                                                  dialog.ComboBox1.SelectedItem = "Groups"
+                                                                  dialog.groupTextBox.Text = "oompa"
+                                                              End Sub)
             Assert.Equal({"Restart Needed"}, captions)
             Assert.Equal("Oompa", File.ReadAllText(Path.Combine(host.Workgroup, "Layouts", "groups.txt")))
         End Using
@@ -67,18 +74,7 @@ Public Class AddonTests
     Public Sub NavBarManagerDialogWarnsOnABlankNameAndWritesNothing()
         Using host As New Host(New getNames())
             LogonWith(host, "Account")
-            Dim captions As New List(Of String)
-            Modal.Answer(Sub() host.MenuItem("tools/navbarmanager").PerformClick(),
-                Sub(form)
-                    Dim dialog As frmRenamingUtility = TryCast(form, frmRenamingUtility)
-                    If dialog Is Nothing Then
-                        captions.Add(form.Text)
-                        form.Close()
-                    Else
-                        dialog.OKButton.PerformClick()
-                    End If
-                End Sub)
-            Assert.Equal({"Invalid Value"}, captions)
+            Assert.Equal({"Invalid Value"}, UseDialog(host, Sub(dialog) dialog.contactTextBox.Text = ""))
             Assert.False(File.Exists(Path.Combine(host.Workgroup, "Layouts", "contacts.txt")))
         End Using
     End Sub
