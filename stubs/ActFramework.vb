@@ -5,7 +5,7 @@ Namespace Act.Framework
 
     Public Class ActFramework
         Public ReadOnly Property SupplementalFileManager As SupplementalFileManager
-        Public ReadOnly Property CurrentUser As New User("Chris Huffman", New Guid("6f1c2a4e-1d5b-4c1e-9a57-2b4f3c9d8e01"))
+        Public ReadOnly Property CurrentUser As New User(New Guid("6f1c2a4e-1d5b-4c1e-9a57-2b4f3c9d8e01"))
         Public ReadOnly Property Teams As TeamManager
         Public ReadOnly Property Companies As New HierarchicalEntityManager(
             New HierarchicalEntity("Acme", "Acme East", "Acme West"),
@@ -19,8 +19,8 @@ Namespace Act.Framework
         Public Sub New(ByVal workgroupPath As String)
             SupplementalFileManager = New SupplementalFileManager(workgroupPath)
             Teams = New TeamManager(
-                New Team("Sales", New Guid("a3d9e7b2-5c41-4f0a-8b6e-7c2d1e0f9a12"), CurrentUser),
-                New Team("Support", New Guid("c8b1f4d6-2e7a-4b93-a05c-6d3e2f1a7b34")))
+                New Team(New Guid("a3d9e7b2-5c41-4f0a-8b6e-7c2d1e0f9a12"), CurrentUser),
+                New Team(New Guid("c8b1f4d6-2e7a-4b93-a05c-6d3e2f1a7b34")))
         End Sub
     End Class
 
@@ -37,22 +37,18 @@ Namespace Act.Framework
     End Class
 
     Public Class User
-        Public ReadOnly Property Name As String
         Public ReadOnly Property ID As Guid
 
-        Friend Sub New(ByVal name As String, ByVal id As Guid)
-            Me.Name = name
+        Friend Sub New(ByVal id As Guid)
             Me.ID = id
         End Sub
     End Class
 
     Public Class Team
-        Public ReadOnly Property Name As String
         Public ReadOnly Property ID As Guid
         Public ReadOnly Property Members As List(Of User)
 
-        Friend Sub New(ByVal name As String, ByVal id As Guid, ByVal ParamArray members() As User)
-            Me.Name = name
+        Friend Sub New(ByVal id As Guid, ByVal ParamArray members() As User)
             Me.ID = id
             Me.Members = New List(Of User)(members)
         End Sub

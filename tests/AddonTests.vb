@@ -80,7 +80,7 @@ Public Class AddonTests
     End Sub
 
     <Fact>
-    Public Sub LogoffRemovesTheMenuItemAndRevokesItsCommand()
+    Public Sub LogoffRemovesTheMenuItem()
         Using host As New Host(New getNames())
             LogonWith(host, "Account")
             Dim tools As ToolStripMenuItem = host.MenuItem("tools")
