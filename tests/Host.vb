@@ -15,7 +15,7 @@ Friend Class Host
 
     Public Sub New(ByVal ParamArray plugins() As IPlugin)
         Directory.CreateDirectory(Workgroup)
-        softwareActivated = False
+        softwareActivated = False : softwareTrial = False
         App = New ActApplication(Workgroup)
         For Each plugin As IPlugin In plugins
             plugin.OnLoad(App)

@@ -9,6 +9,7 @@ Public Class RegisterTests
         Dim assembly As String = GetType(RegisterTests).Assembly.Location
         Microsoft.Win32.Registry.SetValue("HKEY_LOCAL_MACHINE\SOFTWARE\ACT\Install", "InstallPath", Path.GetDirectoryName(assembly) & Path.DirectorySeparatorChar)
         Microsoft.Win32.Registry.SetValue("HKEY_LOCAL_MACHINE\SOFTWARE\ACT\Install", "AppName", Path.GetFileName(assembly))
+        softwareActivated = False
         Dim form As New Register()
         form.Show()
         Return form
