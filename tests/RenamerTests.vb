@@ -11,6 +11,14 @@ Public Class RenamerTests
         Return host.App.CurrentView.Controls("header")
     End Function
 
+    Private Shared Function NewRecordTip(ByVal host As Host) As String
+        Return host.App.Explorer.CommandBarCollection("ACT! Toolbar").ControlCollection("act-ui://new_record").ToolTip
+    End Function
+
+    Private Shared Function EntityTree(ByVal host As Host) As Act.UI.Widgets.HierarchicalEntityInfoTree
+        Return Find.All(Of Act.UI.Widgets.HierarchicalEntityInfoTree)(host.App.CurrentView)(0)
+    End Function
+
     <Fact>
     Public Sub RenameContactRenamesEverywhereAndWritesTheStockWordsBackAtLogoff()
         contactName = "Client" : contactsName = "Clients"
@@ -25,7 +33,7 @@ Public Class RenamerTests
             Assert.Equal("Clients", Find.All(Of Act.Shared.Windows.Forms.TreeView)(host.App.CurrentView)(0).Nodes(0).Text)
 
             NavBar(host).Groups("Contacts").PerformClick()
-            Assert.Equal("New Client", host.App.Explorer.CommandBarCollection("ACT! Toolbar").ControlCollection("act-ui://new_record").ToolTip)
+            Assert.Equal("New Client", NewRecordTip(host))
             Assert.Equal("U&ndo Changes to Client", host.MenuItem("edit").SubItems(1).Text)
 
             Dim newContact As ToolStripItem = host.MenuItem("contact/new"), group As NavBarGroup = NavBar(host).Groups("Contacts")
@@ -44,8 +52,8 @@ Public Class RenamerTests
             Assert.Equal("Accounts", NavBar(host).Groups("Companies").Text)
 
             NavBar(host).Groups("Companies").PerformClick()
-            Assert.Equal("New Account", host.App.Explorer.CommandBarCollection("ACT! Toolbar").ControlCollection("act-ui://new_record").ToolTip)
-            Dim tree As Act.UI.Widgets.HierarchicalEntityInfoTree = Find.All(Of Act.UI.Widgets.HierarchicalEntityInfoTree)(host.App.CurrentView)(0)
+            Assert.Equal("New Account", NewRecordTip(host))
+            Dim tree As Act.UI.Widgets.HierarchicalEntityInfoTree = EntityTree(host)
             Assert.Equal("All Accounts - 1 account(s), 2 division(s)", tree.Nodes(0).Text)
             Assert.Equal("Groups/Accounts", Find.All(Of TabPage)(host.App.CurrentView)(1).Text)
 
@@ -67,8 +75,8 @@ Public Class RenamerTests
             Assert.Equal("Teams", NavBar(host).Groups("Groups").Text)
 
             NavBar(host).Groups("Groups").PerformClick()
-            Assert.Equal("New Team", host.App.Explorer.CommandBarCollection("ACT! Toolbar").ControlCollection("act-ui://new_record").ToolTip)
-            Dim tree As Act.UI.Widgets.HierarchicalEntityInfoTree = Find.All(Of Act.UI.Widgets.HierarchicalEntityInfoTree)(host.App.CurrentView)(0)
+            Assert.Equal("New Team", NewRecordTip(host))
+            Dim tree As Act.UI.Widgets.HierarchicalEntityInfoTree = EntityTree(host)
             Assert.Equal("All Teams - 1 team(s), 1 subteam(s)", tree.Nodes(0).Text)
             Assert.Contains("Teams|New Team|New Sub-Team", MenuTexts(Header(host)))
 
@@ -95,7 +103,7 @@ Public Class RenamerTests
             Assert.Equal("Deals", Find.All(Of TabPage)(host.App.CurrentView)(2).Text)
 
             NavBar(host).Groups("Opportunities").PerformClick()
-            Assert.Equal("New Deal", host.App.Explorer.CommandBarCollection("ACT! Toolbar").ControlCollection("act-ui://new_record").ToolTip)
+            Assert.Equal("New Deal", NewRecordTip(host))
 
             Dim item As ToolStripItem = host.MenuItem("lookup/opportunities/allopportunities")
             host.App.Close()
