@@ -573,6 +573,7 @@ Public Class getNames
         Try
             Dim frnChangeDataMonthDate As New frmRenamingUtility(Preferences)
             frnChangeDataMonthDate.ShowDialog(HostApplication)
+            frnChangeDataMonthDate.Dispose()
         Catch ex As Exception
 
         End Try

@@ -61,11 +61,14 @@ Public Class AddonTests
     Public Sub NavBarManagerDialogWritesTheChosenTablesFile()
         Using host As New Host(New getNames())
             LogonWith(host, "Account")
+            Dim shown As frmRenamingUtility = Nothing
             Dim captions As List(Of String) = UseDialog(host, Sub(dialog)
+                                                                  shown = dialog
                                                                   dialog.ComboBox1.SelectedItem = "Groups"
                                                                   dialog.groupTextBox.Text = "oompa"
                                                               End Sub)
             Assert.Equal({"Restart Needed"}, captions)
+            Assert.True(shown.IsDisposed)
             Assert.Equal("Oompa", File.ReadAllText(Path.Combine(host.Workgroup, "Layouts", "groups.txt")))
         End Using
     End Sub
