@@ -42,6 +42,7 @@ Namespace Act.UI
         Public ReadOnly Property CurrentViewName As String
 
         Private ReadOnly commands As New Dictionary(Of String, CommandHandler)
+        Private ReadOnly views As New Dictionary(Of String, Form)
         Private ReadOnly viewArea As New Panel With {.Dock = DockStyle.Fill}
         Private WithEvents menuBar As Bar = HostMenus.BuildMenuBar()
         Private WithEvents toolBar As Bar = HostMenus.BuildToolbar()
@@ -77,14 +78,21 @@ Namespace Act.UI
             MyBase.OnFormClosing(e)
         End Sub
 
-        ''' <summary>Shows the view of that name in the window, then raises ViewLoaded.</summary>
+        ''' <summary>
+        ''' Shows the view of that name in the window, then raises ViewLoaded. Each view is built once
+        ''' and kept, as the host keeps its views: the one left is hidden, not thrown away.
+        ''' </summary>
         Public Sub ShowView(ByVal name As String)
-            Dim view As Form = HostViews.BuildView(name, ActFramework)
-            view.TopLevel = False
-            view.FormBorderStyle = FormBorderStyle.None
-            view.Dock = DockStyle.Fill
-            If CurrentView IsNot Nothing Then CurrentView.Dispose()
-            viewArea.Controls.Add(view)
+            Dim view As Form = Nothing
+            If Not views.TryGetValue(name, view) Then
+                view = HostViews.BuildView(name, ActFramework)
+                view.TopLevel = False
+                view.FormBorderStyle = FormBorderStyle.None
+                view.Dock = DockStyle.Fill
+                viewArea.Controls.Add(view)
+                views(name) = view
+            End If
+            If CurrentView IsNot Nothing AndAlso CurrentView IsNot view Then CurrentView.Hide()
             view.Show()
             _CurrentView = view
             _CurrentViewName = name

@@ -57,7 +57,10 @@ Public Class RenamerTests
             Assert.Equal("All Accounts - 1 account(s), 2 division(s)", tree.Nodes(0).Text)
             Assert.Equal("Groups/Accounts", Find.All(Of TabPage)(host.App.CurrentView)(1).Text)
 
+            NavBar(host).Groups("Groups").PerformClick()
             host.MenuItem("lookup/companies/all").PerformClick()
+            NavBar(host).Groups("Companies").PerformClick()
+            Assert.Same(tree, EntityTree(host))
             Assert.Equal("All Accounts - 3 account(s), 3 division(s)", tree.Nodes(0).Text)
 
             Dim item As ToolStripItem = host.MenuItem("report/company/directory")
@@ -80,7 +83,10 @@ Public Class RenamerTests
             Assert.Equal("All Teams - 1 team(s), 1 subteam(s)", tree.Nodes(0).Text)
             Assert.Contains("Teams|New Team|New Sub-Team", MenuTexts(Header(host)))
 
+            NavBar(host).Groups("Companies").PerformClick()
             host.MenuItem("lookup/group/all").PerformClick()
+            NavBar(host).Groups("Groups").PerformClick()
+            Assert.Same(tree, EntityTree(host))
             Assert.Equal("All Teams - 3 team(s), 3 subteam(s)", tree.Nodes(0).Text)
 
             Dim item As ToolStripItem = host.MenuItem("group/newsubgroup")
