@@ -322,18 +322,10 @@ Public Class RenameCompany
                         ' Only the selected page's controls are walked. Other pages are renamed
                         ' when they are selected, through viewTabControl_SelectedIndexChanged.
                         If CType(ucc.Parent, TabControl).SelectedTab Is ucc Then
-                            If ucc.Controls.Count > 0 Then
-                                For Each c As Control In ucc.Controls
-                                    ccontrols(c)
-                                Next
-                            End If
+                            ccontrols(ucc)
                         End If
                     Else
-                        If ucc.Controls.Count > 0 Then
-                            For Each c As Control In ucc.Controls
-                                ccontrols(c)
-                            Next
-                        End If
+                        ccontrols(ucc)
                     End If
                 Next
 
@@ -415,18 +407,10 @@ Public Class RenameCompany
                         If Not tb.Text.ToUpper.Contains(Module1.companyName.ToUpper) And Not tb.Text.ToUpper.Contains(Module1.companiesName.ToUpper) Then tb.Text = tb.Text.Replace("Company", Module1.companyName)
 
                         If CType(ucc.Parent, TabControl).SelectedTab Is ucc Then
-                            If ucc.Controls.Count > 0 Then
-                                For Each c As Control In ucc.Controls
-                                    oppertunitycontrols(c)
-                                Next
-                            End If
+                            oppertunitycontrols(ucc)
                         End If
                     Else
-                        If ucc.Controls.Count > 0 Then
-                            For Each c As Control In ucc.Controls
-                                oppertunitycontrols(c)
-                            Next
-                        End If
+                        oppertunitycontrols(ucc)
                     End If
                 Next
             End If

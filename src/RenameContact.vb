@@ -276,18 +276,10 @@ Public Class RenameContact
                         ' Only the selected page's contents are walked here; other pages' contents
                         ' are left until they are selected.
                         If tbc.SelectedTab Is tb Then
-                            If tb.Controls.Count > 0 Then
-                                For Each cd As Control In tb.Controls
-                                    ccontrols(cd)
-                                Next
-                            End If
+                            ccontrols(tb)
                         End If
                     Else
-                        If c.Controls.Count > 0 Then
-                            For Each cd As Control In c.Controls
-                                ccontrols(cd)
-                            Next
-                        End If
+                        ccontrols(c)
                     End If
                 Next
             End If
@@ -360,18 +352,10 @@ Public Class RenameContact
                         If Not tb.Text.ToUpper.Contains(contactName.ToUpper) And Not tb.Text.ToUpper.Contains(contactsName.ToUpper) Then tb.Text = tb.Text.Replace("Contact", contactName)
                         Dim tbc As TabControl = CType(tb.Parent, TabControl)
                         If tbc.SelectedTab Is tb Then
-                            If tb.Controls.Count > 0 Then
-                                For Each cd As Control In tb.Controls
-                                    oppertunitycontrols(cd)
-                                Next
-                            End If
+                            oppertunitycontrols(tb)
                         End If
                     Else
-                        If c.Controls.Count > 0 Then
-                            For Each cd As Control In c.Controls
-                                oppertunitycontrols(cd)
-                            Next
-                        End If
+                        oppertunitycontrols(c)
                     End If
                 Next
             End If

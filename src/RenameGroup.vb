@@ -275,18 +275,10 @@ Public Class RenameGroup
 						' Only the selected tab's contents are walked. Other tabs are handled when
 						' they are selected, through viewTabControl_SelectedIndexChanged.
 						If (DirectCast(tpg.Parent, System.Windows.Forms.TabControl)).SelectedTab Is tpg Then
-							If tpg.Controls.Count > 0 Then
-								For Each c As Windows.Forms.Control In tpg.Controls
-									ccontrols(c)
-								Next
-							End If
+							ccontrols(tpg)
 						End If
 					Else
-						If cctl.Controls.Count > 0 Then
-							For Each c As Windows.Forms.Control In cctl.Controls
-								ccontrols(c)
-							Next
-						End If
+						ccontrols(cctl)
 					End If
 				Next
 			End If
@@ -388,18 +380,10 @@ Public Class RenameGroup
 						End If
 
 						If (DirectCast(tpg.Parent, System.Windows.Forms.TabControl)).SelectedTab Is tpg Then
-							If tpg.Controls.Count > 0 Then
-								For Each c As Windows.Forms.Control In tpg.Controls
-									oppertunitycontrols(c)
-								Next
-							End If
+							oppertunitycontrols(tpg)
 						End If
 					Else
-						If cctl.Controls.Count > 0 Then
-							For Each c As Windows.Forms.Control In cctl.Controls
-								oppertunitycontrols(c)
-							Next
-						End If
+						oppertunitycontrols(cctl)
 					End If
 				Next
 			End If

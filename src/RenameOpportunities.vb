@@ -269,24 +269,14 @@ Public Class RenameOpportunities
                         If Not CType(tp.Parent, TabControl).SelectedTab Is tp Then
 
                         Else
-                            If tp.Controls.Count > 0 Then
-                                For Each c As Control In tp.Controls
-                                    ccontrols(c)
-
-                                Next
-
-                            End If
+                            ccontrols(tp)
 
 
                         End If
 
 
                     Else
-                        If cset.Controls.Count > 0 Then
-                            For Each c As Control In cset.Controls
-                                ccontrols(c)
-                            Next
-                        End If
+                        ccontrols(cset)
                     End If
                 Next
             End If
@@ -377,24 +367,14 @@ Public Class RenameOpportunities
                         If Not CType(tp.Parent, TabControl).SelectedTab Is tp Then
 
                         Else
-                            If tp.Controls.Count > 0 Then
-                                For Each c As Control In tp.Controls
-                                    oppertunitycontrols(c)
-
-                                Next
-
-                            End If
+                            oppertunitycontrols(tp)
 
 
                         End If
 
 
                     Else
-                        If cset.Controls.Count > 0 Then
-                            For Each c As Control In cset.Controls
-                                oppertunitycontrols(c)
-                            Next
-                        End If
+                        oppertunitycontrols(cset)
                     End If
                 Next
             End If

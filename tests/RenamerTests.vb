@@ -15,6 +15,11 @@ Public Class RenamerTests
         Return host.App.Explorer.CommandBarCollection("ACT! Toolbar").ControlCollection("act-ui://new_record").ToolTip
     End Function
 
+    ''' <summary>The panel that fills a tab page of the current view, one level below the page.</summary>
+    Private Shared Function PageContent(ByVal host As Host, ByVal page As Integer) As Control
+        Return Find.All(Of TabPage)(host.App.CurrentView)(page).Controls(0)
+    End Function
+
     Private Shared Function EntityTree(ByVal host As Host) As Act.UI.Widgets.HierarchicalEntityInfoTree
         Return Find.All(Of Act.UI.Widgets.HierarchicalEntityInfoTree)(host.App.CurrentView)(0)
     End Function
@@ -28,6 +33,7 @@ Public Class RenamerTests
             Assert.Equal("Clients", NavBar(host).Groups("Contacts").Text)
             Assert.Equal("Clients", Find.All(Of TabPage)(host.App.CurrentView)(0).Text)
             Assert.Equal("Clients|New Client", MenuTexts(Header(host)).Substring(0, 18))
+            Assert.Equal("Clients|New Client", MenuTexts(PageContent(host, 0)).Substring(0, 18))
 
             host.MenuItem("view/opportunitydetail").PerformClick()
             Assert.Equal("Clients", Find.All(Of Act.Shared.Windows.Forms.TreeView)(host.App.CurrentView)(0).Nodes(0).Text)
@@ -56,12 +62,20 @@ Public Class RenamerTests
             Dim tree As Act.UI.Widgets.HierarchicalEntityInfoTree = EntityTree(host)
             Assert.Equal("All Accounts - 1 account(s), 2 division(s)", tree.Nodes(0).Text)
             Assert.Equal("Groups/Accounts", Find.All(Of TabPage)(host.App.CurrentView)(1).Text)
+            Assert.Contains("Accounts|New Account", MenuTexts(PageContent(host, 0)))
+            Find.All(Of TabControl)(host.App.CurrentView)(0).SelectedIndex = 3
+            Assert.Contains("Accounts|New Account", MenuTexts(PageContent(host, 3)))
 
             NavBar(host).Groups("Groups").PerformClick()
             host.MenuItem("lookup/companies/all").PerformClick()
             NavBar(host).Groups("Companies").PerformClick()
             Assert.Same(tree, EntityTree(host))
             Assert.Equal("All Accounts - 3 account(s), 3 division(s)", tree.Nodes(0).Text)
+
+            host.MenuItem("view/opportunitytab").PerformClick()
+            For Each walked As Control In {PageContent(host, 0), PageContent(host, 0).Controls(0)}
+                Assert.Contains("Accounts|New Account", MenuTexts(walked))
+            Next
 
             Dim item As ToolStripItem = host.MenuItem("report/company/directory")
             host.App.Close()
@@ -82,6 +96,7 @@ Public Class RenamerTests
             Dim tree As Act.UI.Widgets.HierarchicalEntityInfoTree = EntityTree(host)
             Assert.Equal("All Teams - 1 team(s), 1 subteam(s)", tree.Nodes(0).Text)
             Assert.Contains("Teams|New Team|New Sub-Team", MenuTexts(Header(host)))
+            Assert.Contains("Teams|New Team|New Sub-Team", MenuTexts(PageContent(host, 0)))
 
             NavBar(host).Groups("Companies").PerformClick()
             host.MenuItem("lookup/group/all").PerformClick()
