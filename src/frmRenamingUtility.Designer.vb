@@ -132,7 +132,7 @@ Partial Class frmRenamingUtility
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.BackColor = System.Drawing.SystemColors.Window
-        Me.CancelButton = Me.OKButton
+        Me.CancelButton = Me.Button1
         Me.ClientSize = New System.Drawing.Size(347, 250)
         Me.Controls.Add(Me.opportunityTextBox)
         Me.Controls.Add(Me.contactTextBox)

@@ -41,14 +41,18 @@ Public Class AddonTests
     End Sub
 
     ''' <summary>Clicks Tools > NavBar Manager, fills the dialog, and gives the captions of the message boxes.</summary>
-    Private Shared Function UseDialog(ByVal host As Host, ByVal fill As Action(Of frmRenamingUtility)) As List(Of String)
+    Private Shared Function UseDialog(ByVal host As Host, ByVal fill As Action(Of frmRenamingUtility), Optional ByVal escape As Boolean = False) As List(Of String)
         Dim captions As New List(Of String)
         Modal.Answer(Sub() host.MenuItem("tools/navbarmanager").PerformClick(),
             Sub(form)
                 If TypeOf form Is frmRenamingUtility Then
                     Assert.Same(host.App, form.Owner)
                     fill(DirectCast(form, frmRenamingUtility))
-                    DirectCast(form, frmRenamingUtility).OKButton.PerformClick()
+                    If escape Then
+                        form.PreProcessMessage(Message.Create(form.Handle, &H100, New IntPtr(Keys.Escape), IntPtr.Zero))
+                    Else
+                        DirectCast(form, frmRenamingUtility).OKButton.PerformClick()
+                    End If
                 Else
                     captions.Add(form.Text)
                     form.Close()
@@ -78,6 +82,15 @@ Public Class AddonTests
         Using host As New Host(New getNames())
             LogonWith(host, "Account")
             Assert.Equal({"Invalid Value"}, UseDialog(host, Sub(dialog) dialog.contactTextBox.Text = ""))
+            Assert.False(File.Exists(Path.Combine(host.Workgroup, "Layouts", "contacts.txt")))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub EscapeClosesTheDialogWithoutWritingTheName()
+        Using host As New Host(New getNames())
+            LogonWith(host, "Account")
+            Assert.Empty(UseDialog(host, Sub(dialog) dialog.contactTextBox.Text = "Client", escape:=True))
             Assert.False(File.Exists(Path.Combine(host.Workgroup, "Layouts", "contacts.txt")))
         End Using
     End Sub
