@@ -40,7 +40,10 @@ Public Class AddonTests
         End Using
     End Sub
 
-    ''' <summary>Clicks Tools > NavBar Manager, fills the dialog, and gives the captions of the message boxes.</summary>
+    ''' <summary>
+    ''' Clicks Tools > NavBar Manager, fills the dialog, clicks OK (or, with escape, sends it the
+    ''' Escape key as a WM_KEYDOWN message), and gives the captions of the message boxes.
+    ''' </summary>
     Private Shared Function UseDialog(ByVal host As Host, ByVal fill As Action(Of frmRenamingUtility), Optional ByVal escape As Boolean = False) As List(Of String)
         Dim captions As New List(Of String)
         Modal.Answer(Sub() host.MenuItem("tools/navbarmanager").PerformClick(),
