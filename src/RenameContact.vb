@@ -240,8 +240,8 @@ Public Class RenameContact
                     ' null menu fails on ToString. Either way the exception only skips menu
                     ' renaming, and the tab and child handling below still run. Only two menu
                     ' levels are renamed.
-                    If Not ctl.GetType.GetProperty("ContextMenu").GetValue(DirectCast(ctl, Object), Nothing).ToString = "" Then
-                        For Each menu As MenuItem In DirectCast(ctl.GetType.GetProperty("ContextMenu").GetValue(DirectCast(ctl, Object), Nothing), ContextMenu).MenuItems
+                    If Not ctl.GetType.GetProperty("ContextMenu").GetValue(ctl, Nothing).ToString = "" Then
+                        For Each menu As MenuItem In DirectCast(ctl.GetType.GetProperty("ContextMenu").GetValue(ctl, Nothing), ContextMenu).MenuItems
 
                             If menu.Text.ToUpper.Replace("&", "").Contains("CONTACTS") And Not menu.Text.ToUpper.Replace("&", "").Contains(contactsName.ToUpper) And Not menu.Text.ToUpper.Replace("&", "").Contains(contactName.ToUpper) Then menu.Text = menu.Text.Replace("&", "").Replace("Contacts", contactsName)
                             If menu.Text.ToUpper.Replace("&", "").Contains("CONTACT") And Not menu.Text.ToUpper.Replace("&", "").Contains(contactsName.ToUpper) And Not menu.Text.ToUpper.Replace("&", "").Contains(contactName.ToUpper) Then menu.Text = menu.Text.Replace("&", "").Replace("Contact", contactName)
@@ -295,8 +295,8 @@ Public Class RenameContact
             If Not ctl.GetType.ToString.ToUpper.Contains("ACT.UI.DESIGNER") Then
 
                 Try
-                    If Not ctl.GetType.GetProperty("ContextMenu").GetValue(DirectCast(ctl, Object), Nothing).ToString = "" Then
-                        For Each menu As MenuItem In DirectCast(ctl.GetType.GetProperty("ContextMenu").GetValue(DirectCast(ctl, Object), Nothing), ContextMenu).MenuItems
+                    If Not ctl.GetType.GetProperty("ContextMenu").GetValue(ctl, Nothing).ToString = "" Then
+                        For Each menu As MenuItem In DirectCast(ctl.GetType.GetProperty("ContextMenu").GetValue(ctl, Nothing), ContextMenu).MenuItems
 
                             If menu.Text.ToUpper.Replace("&", "").Contains("CONTACTS") And Not menu.Text.ToUpper.Replace("&", "").Contains(contactsName.ToUpper) And Not menu.Text.ToUpper.Replace("&", "").Contains(contactName.ToUpper) Then menu.Text = menu.Text.Replace("&", "").Replace("Contacts", contactsName)
                             If menu.Text.ToUpper.Replace("&", "").Contains("CONTACT") And Not menu.Text.ToUpper.Replace("&", "").Contains(contactsName.ToUpper) And Not menu.Text.ToUpper.Replace("&", "").Contains(contactName.ToUpper) Then menu.Text = menu.Text.Replace("&", "").Replace("Contact", contactName)
