@@ -49,7 +49,7 @@ Public Class RenameCompany
 
     End Sub
 
-    Private Sub actApp_AFterlogon(ByVal sender As Object, ByVal e As System.EventArgs) Handles actApp.AfterLogonFinalized
+    Private Sub actApp_AfterLogonFinalized(ByVal sender As Object, ByVal e As System.EventArgs) Handles actApp.AfterLogonFinalized
 
         updateMenus()
 

@@ -35,7 +35,7 @@ Public Class RenameGroup
 	End Sub
 
 
-	Private Sub actApp_AFterlogon(sender As Object, e As EventArgs) Handles actApp.AfterLogonFinalized
+	Private Sub actApp_AfterLogonFinalized(sender As Object, e As EventArgs) Handles actApp.AfterLogonFinalized
 		updateMenus()
 	End Sub
 

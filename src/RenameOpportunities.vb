@@ -36,7 +36,7 @@ Public Class RenameOpportunities
 
     End Sub
 
-    Private Sub actApp_AFterlogon(ByVal sender As Object, ByVal e As System.EventArgs) Handles actApp.AfterLogonFinalized
+    Private Sub actApp_AfterLogonFinalized(ByVal sender As Object, ByVal e As System.EventArgs) Handles actApp.AfterLogonFinalized
         updateMenus()
     End Sub
     ''' <summary>
