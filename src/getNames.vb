@@ -571,9 +571,9 @@ Public Class getNames
 
     Public Sub OpenUtility()
         Try
-            Dim frnChangeDataMonthDate As New frmRenamingUtility(Preferences)
-            frnChangeDataMonthDate.ShowDialog(HostApplication)
-            frnChangeDataMonthDate.Dispose()
+            Dim renamingUtility As New frmRenamingUtility(Preferences)
+            renamingUtility.ShowDialog(HostApplication)
+            renamingUtility.Dispose()
         Catch ex As Exception
 
         End Try
