@@ -191,10 +191,10 @@ Public Class RenameCompany
                 ' Find searches all nested controls. Each match is cast to a TreeView, and
                 ' Nodes(2) is taken as the companies node. A different type or fewer nodes throws
                 ' into the Catch.
-                Dim check() As Control = frm.Controls.Find("New Associated With1", True)
-                For x As Integer = 0 To check.Length - 1
-                    Dim cmb As Act.Shared.Windows.Forms.TreeView = check(x)
-                    cmb.Nodes(2).Text = Module1.companiesName
+                Dim controls() As Control = frm.Controls.Find("New Associated With1", True)
+                For x As Integer = 0 To controls.Length - 1
+                    Dim tv As Act.Shared.Windows.Forms.TreeView = controls(x)
+                    tv.Nodes(2).Text = Module1.companiesName
                 Next
             End If
         Catch ex As Exception

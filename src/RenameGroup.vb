@@ -137,10 +137,10 @@ Public Class RenameGroup
 				Next
 			End If
 			If actApp.CurrentViewName = "Act.UI.IOpportunityDetailView" Then
-				Dim x1 As Windows.Forms.Control() = frm.Controls.Find("New Associated With1", True)
-				For Each tn As Act.Shared.Windows.Forms.TreeView In x1
+				Dim controls As Windows.Forms.Control() = frm.Controls.Find("New Associated With1", True)
+				For Each tv As Act.Shared.Windows.Forms.TreeView In controls
 					' The second node of each matching tree receives the plural label.
-					tn.Nodes(1).Text = groupsName
+					tv.Nodes(1).Text = groupsName
 				Next
 
 			End If
