@@ -323,9 +323,8 @@ Public Class RenameGroup
 
 				End Try
 				If TypeOf (ctl) Is Windows.Forms.TabControl Then
-					Dim tc As Windows.Forms.TabControl = DirectCast(ctl, Windows.Forms.TabControl)
 					' Tab switches in this view are handled by ccontrols, not oppertunitycontrols.
-					viewTabControl = tc
+					viewTabControl = DirectCast(ctl, Windows.Forms.TabControl)
 
 
 				End If
