@@ -21,7 +21,6 @@ Public Class RenameOpportunities
     Private WithEvents nb As NavBar
     Private WithEvents viewTabControl As TabControl
     Dim expbar As DevComponents.DotNetBar.Bar
-    Dim count As Integer
 
     ''' <summary>
     ''' Only the reference is kept here. The first renaming pass runs from the AfterLogonFinalized
