@@ -79,7 +79,6 @@ Public Class RenameCompany
     ''' in it, including the toolbar. The navbar block below has its own Try and still runs.
     ''' </summary>
     Sub updateMenus()
-        Dim ex As Exception
 #Region "Menu and Toolbar"
         Try
             ' Index 0 is taken as the main menu bar that holds the act-ui item keys used below.
@@ -148,7 +147,7 @@ Public Class RenameCompany
             'Toolbar
             actApp.Explorer.CommandBarCollection("ACT! Toolbar").ControlCollection("act-ui://insertnote").Text = "Note "
             actApp.Explorer.CommandBarCollection("ACT! Toolbar").ControlCollection("act-ui://recordhistory").Text = "History "
-        Catch ex
+        Catch ex As Exception
         End Try
 #End Region
 
@@ -168,7 +167,7 @@ Public Class RenameCompany
             ' the caption is renamed.
             nb.Groups("Companies").Text = Module1.companiesName
             nb.Groups("Companies").NavigationPaneCollapsedGroupAreaText = Module1.companiesName
-        Catch ex
+        Catch ex As Exception
         End Try
     End Sub
     Private Sub actApp_ViewLoaded(ByVal sender As Object, ByVal e As Act.UI.ViewEventArgs) Handles actApp.ViewLoaded
