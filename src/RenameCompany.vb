@@ -312,19 +312,19 @@ Public Class RenameCompany
 
                 End If
 
-                For Each ucc As Control In ctl.Controls
-                    If TypeOf ucc Is TabPage Then
-                        Dim tb As TabPage = ucc
+                For Each c As Control In ctl.Controls
+                    If TypeOf c Is TabPage Then
+                        Dim tb As TabPage = c
                         If Not tb.Text.ToUpper.Contains(Module1.companyName.ToUpper) And Not tb.Text.ToUpper.Contains(Module1.companiesName.ToUpper) Then tb.Text = tb.Text.Replace("Companies", Module1.companiesName)
                         If Not tb.Text.ToUpper.Contains(Module1.companyName.ToUpper) And Not tb.Text.ToUpper.Contains(Module1.companiesName.ToUpper) Then tb.Text = tb.Text.Replace("Company", Module1.companyName)
 
                         ' Only the selected page's controls are walked. Other pages are renamed
                         ' when they are selected, through viewTabControl_SelectedIndexChanged.
-                        If CType(ucc.Parent, TabControl).SelectedTab Is ucc Then
-                            ccontrols(ucc)
+                        If CType(c.Parent, TabControl).SelectedTab Is c Then
+                            ccontrols(c)
                         End If
                     Else
-                        ccontrols(ucc)
+                        ccontrols(c)
                     End If
                 Next
 
@@ -391,25 +391,25 @@ Public Class RenameCompany
 
                 End If
 
-                For Each ucc As Control In ctl.Controls
-                    If TypeOf ucc Is C1.Win.C1FlexGrid.C1FlexGrid Then
-                        Dim grid As C1.Win.C1FlexGrid.C1FlexGrid = ucc
+                For Each c As Control In ctl.Controls
+                    If TypeOf c Is C1.Win.C1FlexGrid.C1FlexGrid Then
+                        Dim grid As C1.Win.C1FlexGrid.C1FlexGrid = c
                         For Each Col As C1.Win.C1FlexGrid.Column In grid.Cols
                             If Not Col.Caption.ToUpper.Contains(Module1.companyName.ToUpper) And Not Col.Caption.ToUpper.Contains(Module1.companiesName.ToUpper) Then Col.Caption = Col.Caption.Replace("Companies", Module1.companiesName)
                             If Not Col.Caption.ToUpper.Contains(Module1.companyName.ToUpper) And Not Col.Caption.ToUpper.Contains(Module1.companiesName.ToUpper) Then Col.Caption = Col.Caption.Replace("Company", Module1.companyName)
                         Next
                     End If
 
-                    If TypeOf ucc Is TabPage Then
-                        Dim tb As TabPage = ucc
+                    If TypeOf c Is TabPage Then
+                        Dim tb As TabPage = c
                         If Not tb.Text.ToUpper.Contains(Module1.companyName.ToUpper) And Not tb.Text.ToUpper.Contains(Module1.companiesName.ToUpper) Then tb.Text = tb.Text.Replace("Companies", Module1.companiesName)
                         If Not tb.Text.ToUpper.Contains(Module1.companyName.ToUpper) And Not tb.Text.ToUpper.Contains(Module1.companiesName.ToUpper) Then tb.Text = tb.Text.Replace("Company", Module1.companyName)
 
-                        If CType(ucc.Parent, TabControl).SelectedTab Is ucc Then
-                            oppertunitycontrols(ucc)
+                        If CType(c.Parent, TabControl).SelectedTab Is c Then
+                            oppertunitycontrols(c)
                         End If
                     Else
-                        oppertunitycontrols(ucc)
+                        oppertunitycontrols(c)
                     End If
                 Next
             End If

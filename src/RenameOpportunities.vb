@@ -252,9 +252,9 @@ Public Class RenameOpportunities
                     viewTabControl = tp.Parent
                 End If
 
-                For Each cset As Control In ctl.Controls
-                    If TypeOf (cset) Is TabPage Then
-                        Dim tp As TabPage = cset
+                For Each c As Control In ctl.Controls
+                    If TypeOf (c) Is TabPage Then
+                        Dim tp As TabPage = c
                         If Not tp.Text.ToUpper.Contains(opportunityName.ToUpper) And Not tp.Text.ToUpper.Contains(opportunitiesName.ToUpper) Then
                             tp.Text = tp.Text.Replace("Opportunities", opportunitiesName)
                         End If
@@ -275,7 +275,7 @@ Public Class RenameOpportunities
 
 
                     Else
-                        ccontrols(cset)
+                        ccontrols(c)
                     End If
                 Next
             End If
@@ -341,9 +341,9 @@ Public Class RenameOpportunities
 
                 End If
 
-                For Each cset As Control In ctl.Controls
-                    If TypeOf (cset) Is C1.Win.C1FlexGrid.C1FlexGrid Then
-                        Dim gr As C1.Win.C1FlexGrid.C1FlexGrid = cset
+                For Each c As Control In ctl.Controls
+                    If TypeOf (c) Is C1.Win.C1FlexGrid.C1FlexGrid Then
+                        Dim gr As C1.Win.C1FlexGrid.C1FlexGrid = c
                         For Each gc As C1.Win.C1FlexGrid.Column In gr.Cols
                             If Not gc.Caption.ToUpper.Contains(opportunityName.ToUpper) And Not gc.Caption.ToUpper.Contains(opportunitiesName.ToUpper) Then
                                 gc.Caption = gc.Caption.Replace("Opportunities", opportunitiesName)
@@ -354,8 +354,8 @@ Public Class RenameOpportunities
                         Next
                     End If
 
-                    If TypeOf (cset) Is TabPage Then
-                        Dim tp As TabPage = cset
+                    If TypeOf (c) Is TabPage Then
+                        Dim tp As TabPage = c
                         If Not tp.Text.ToUpper.Contains(opportunityName.ToUpper) And Not tp.Text.ToUpper.Contains(opportunitiesName.ToUpper) Then
                             tp.Text = tp.Text.Replace("Opportunities", opportunitiesName)
                         End If
@@ -373,7 +373,7 @@ Public Class RenameOpportunities
 
 
                     Else
-                        oppertunitycontrols(cset)
+                        oppertunitycontrols(c)
                     End If
                 Next
             End If
